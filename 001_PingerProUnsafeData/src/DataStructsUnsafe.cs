@@ -170,16 +170,17 @@ namespace PingerProUnsafeData
             public fixed byte name[80];                   // 80 bytes
             /// <summary>
             /// Reads the index-th record from a buffer of back-to-back ip_addr_s records using a
-            /// fixed stride of 172 bytes. For example, index 2 starts at byte 344.
+            /// fixed stride of 166 bytes, as pinglist (11 x 166) and pingrange (2 x 166) hold
+            /// them. For example, index 2 starts at byte 332.
             /// </summary>
             public unsafe ip_addr_s(byte[] data, int index)
             {
                 // The offset is widened to long before multiplying so the bounds check itself
                 // cannot wrap. A negative index is rejected before the array is touched.
-                RequireLength(data, (long)index * 172, sizeof(ip_addr_s));
+                RequireLength(data, (long)index * 166, sizeof(ip_addr_s));
                 // Pinning stops the garbage collector from moving the array while the pointer is
                 // in use.
-                fixed (byte* p = &data[index * 172])
+                fixed (byte* p = &data[index * 166])
                 {
                     ip_addr_s* obj = (ip_addr_s*)p;
                     // Bitwise copy of sizeof(ip_addr_s) bytes. The buffer must hold the bytes

@@ -77,8 +77,8 @@ Module PingerProLib
     End Function
 
     ''' <summary>
-    ''' Any ready drive whose volume label equals name exactly is accepted; the drive type is not
-    ''' checked. The first match in drive order wins, and any exception ends the search with False.
+    ''' Any ready drive whose volume label, or the last folder of it (Mono gives the mount path as
+    ''' the label), equals name exactly is accepted; the drive type is not checked. The first match in drive order wins, and any exception ends the search with False.
     ''' </summary>
     Function DetectRemovableDrive(ByVal name As String, ByRef foundDrive As IO.DriveInfo) As Boolean
 
@@ -88,7 +88,7 @@ Module PingerProLib
                 ' Reading VolumeLabel on a drive that is not ready throws, so those drives are
                 ' skipped.
                 If nfo.IsReady Then
-                    If nfo.VolumeLabel = name Then
+                    If nfo.VolumeLabel = name OrElse IO.Path.GetFileName(nfo.VolumeLabel) = name Then
                         foundDrive = nfo
                         Return True
                     End If
@@ -117,9 +117,8 @@ Module PingerProLib
             dirName = fbd.SelectedPath
             ' Without the labelled drive nothing is copied and the result stays False.
             If DetectRemovableDrive("PINGERPRO", myDrive) Then
-                ' A drive root's DirectoryInfo text ends with a backslash, so the file name is
-                ' appended directly.
-                compFileName = (myDrive.RootDirectory.ToString()) & compFileName
+                ' Path.Combine adds the separator that a drive root lacks under Mono.
+                compFileName = IO.Path.Combine(myDrive.RootDirectory.ToString(), compFileName)
                 Using zip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(compFileName)
                     For Each Entry In zip
                         foundItem = FindListItemByText(list, Entry.FileName)
@@ -191,7 +190,7 @@ Module PingerProLib
         ' already in the data folder. A drive without the archive gives an empty list with no
         ' fallback.
         If DetectRemovableDrive("PINGERPRO", myDrive) Then
-            compFileName = myDrive.RootDirectory.ToString() & compFileName
+            compFileName = IO.Path.Combine(myDrive.RootDirectory.ToString(), compFileName)
 
             If System.IO.File.Exists(compFileName) Then
                 Using zip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(compFileName)
@@ -231,7 +230,7 @@ Module PingerProLib
         Dim compFileName As String = "testdata.zip"
 
         If DetectRemovableDrive("PINGERPRO", myDrive) Then
-            compFileName = myDrive.RootDirectory.ToString() & compFileName
+            compFileName = IO.Path.Combine(myDrive.RootDirectory.ToString(), compFileName)
 
             Dim fInfo As New System.IO.FileInfo(compFileName)
             If fInfo.Exists Then
@@ -325,7 +324,7 @@ Module PingerProLib
                     PdfDoc.Add(New Paragraph(" ", localfontPortCfg))
 
                     Dim wm As Bitmap = GenerateWiremap(d.w11_result, d.w12_result)
-                    newImage = Image.GetInstance(wm, BaseColor.WHITE)
+                    newImage = Image.GetInstance(ImageBytes(wm, System.Drawing.Imaging.ImageFormat.Png))
                     t = New PdfPTable(1)
                     t.DefaultCell.Border = 0
                     t.DefaultCell.HorizontalAlignment = 1
@@ -679,7 +678,7 @@ Module PingerProLib
                     PdfDoc.Add(New Paragraph(d.switchinfo_results_string, localfontPortCfg))
                     PdfDoc.Add(p)
                 Case 2, 3
-                    If (d.switchinfo_results.protocol_type <> "NONE") Then
+                    If (d.switchinfo_results.protocol_type <> "None") Then
                         PdfDoc.Add(New Paragraph("CDP/LLDP Details", localfontPortCfg))
                         PdfDoc.Add(New Paragraph(" ", localfontPortCfg))
                         PdfDoc.Add(TableSwitchinfoResults(d.switchinfo_results))
@@ -1060,23 +1059,23 @@ Module PingerProLib
         t.SetWidths(x)
 
         t.AddCell(New Phrase(CustomStrings.StrIdentityRequest & ":", localfontPortCfg))
-        newImage = Image.GetInstance(GetCheckImage(s.identity_request), System.Drawing.Imaging.ImageFormat.Jpeg)
+        newImage = Image.GetInstance(ImageBytes(GetCheckImage(s.identity_request), System.Drawing.Imaging.ImageFormat.Jpeg))
         t.AddCell(newImage)
 
         t.AddCell(New Phrase(CustomStrings.StrIdentityResponse & ":", localfontPortCfg))
-        newImage = Image.GetInstance(GetCheckImage(s.identity_response), System.Drawing.Imaging.ImageFormat.Jpeg)
+        newImage = Image.GetInstance(ImageBytes(GetCheckImage(s.identity_response), System.Drawing.Imaging.ImageFormat.Jpeg))
         t.AddCell(newImage)
 
         t.AddCell(New Phrase(CustomStrings.StrEapRequestChallange & ":", localfontPortCfg))
-        newImage = Image.GetInstance(GetCheckImage(s.eap_challenge), System.Drawing.Imaging.ImageFormat.Jpeg)
+        newImage = Image.GetInstance(ImageBytes(GetCheckImage(s.eap_challenge), System.Drawing.Imaging.ImageFormat.Jpeg))
         t.AddCell(newImage)
 
         t.AddCell(New Phrase(CustomStrings.StrEapIdentityResponse & ":", localfontPortCfg))
-        newImage = Image.GetInstance(GetCheckImage(s.eap_response), System.Drawing.Imaging.ImageFormat.Jpeg)
+        newImage = Image.GetInstance(ImageBytes(GetCheckImage(s.eap_response), System.Drawing.Imaging.ImageFormat.Jpeg))
         t.AddCell(newImage)
 
         t.AddCell(New Phrase(CustomStrings.StrEapSuccess & ":", localfontPortCfg))
-        newImage = Image.GetInstance(GetCheckImage(s.eap_success), System.Drawing.Imaging.ImageFormat.Jpeg)
+        newImage = Image.GetInstance(ImageBytes(GetCheckImage(s.eap_success), System.Drawing.Imaging.ImageFormat.Jpeg))
         t.AddCell(newImage)
 
         Return t
@@ -1122,6 +1121,16 @@ Module PingerProLib
         t.AddCell(New Phrase(s.voip_vlan, localfontPortCfg))
 
         Return t
+    End Function
+
+    ''' <summary>
+    ''' Encodes an image in the given format, since Image.GetInstance takes the encoded bytes.
+    ''' </summary>
+    Private Function ImageBytes(ByVal img As System.Drawing.Image, ByVal format As System.Drawing.Imaging.ImageFormat) As Byte()
+        Using ms As New MemoryStream()
+            img.Save(ms, format)
+            Return ms.ToArray()
+        End Using
     End Function
 
     ''' <summary>
@@ -1290,7 +1299,7 @@ Module PingerProLib
         t.AddCell(New Phrase("Min", localfontPortCfg))
         t.AddCell(New Phrase(ConvSfpPower(results.sfp_data.rxmin), localfontPortCfg))
         t.AddCell(New Phrase("Max", localfontPortCfg))
-        t.AddCell(New Phrase(ConvSfpPower(results.sfp_data.rxavg), localfontPortCfg))
+        t.AddCell(New Phrase(ConvSfpPower(results.sfp_data.rxmax), localfontPortCfg))
         t.AddCell(New Phrase("Avg", localfontPortCfg))
         t.AddCell(New Phrase(ConvSfpPower(results.sfp_data.rxavg), localfontPortCfg))
         t.AddCell(New Phrase(" ", localfontPortCfg))
@@ -1962,6 +1971,7 @@ Module PingerProLib
 
             Dim ver As UInt32 = ReadDataFileRevision(br)
             br.Close()
+            Return ver
         Catch ex As Exception
             br.Close()
             Return 0
