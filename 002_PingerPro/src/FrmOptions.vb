@@ -3,6 +3,7 @@ Public Class FrmOptions
     Public Logger As ErrorLogger
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        My.Settings.CompanyName = TextCompanyName.Text
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -50,6 +51,18 @@ Public Class FrmOptions
             Logger.WriteToErrorLog("Error Copying Logo File", "ButtonLogoFile_Click", ErrorLogger.ErrorType.FileIO)
         End Try
 
+    End Sub
+
+    Private Sub ButtonClearLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonClearLogo.Click
+        Dim logoFile As String = PingerProLib.GetAppDataPath() + "\custicon.jpg"
+
+        Try
+            If System.IO.File.Exists(logoFile) Then
+                System.IO.File.Delete(logoFile)
+            End If
+        Catch ex As Exception
+            Logger.WriteToErrorLog("Error Deleting Logo File", "ButtonClearLogo_Click", ErrorLogger.ErrorType.FileIO)
+        End Try
     End Sub
 
 End Class
