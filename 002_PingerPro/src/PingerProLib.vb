@@ -505,13 +505,13 @@ Module PingerProLib
                             pWriter = PdfWriter.GetInstance(iDoc, New FileStream(dataFile & ".pdf", FileMode.Create))
                             iDoc.Open()
                             GenerateReportGeneric(dataFile, iDoc, pWriter, False, CSVReport)
-                            pWriter.Close()
                         Catch ioe As IOException
                             MsgBox("File Access Error Creating PDF File!", MsgBoxStyle.Critical)
                         Catch ex As Exception
 
                         Finally
-                            ' The document is closed even when writing fails.
+                            ' The document is closed even when writing fails. Closing it also closes the
+                            ' writer; closing the writer first would write the file twice.
                             iDoc.Close()
                         End Try
                         If OpenReports Then
