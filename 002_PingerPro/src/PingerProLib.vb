@@ -78,7 +78,8 @@ Module PingerProLib
 
     ''' <summary>
     ''' Any ready drive whose volume label, or the last folder of it (Mono gives the mount path as
-    ''' the label), equals name exactly is accepted; the drive type is not checked. The first match in drive order wins, and any exception ends the search with False.
+    ''' the label), equals name exactly is accepted; the drive type is not checked. The first match
+    ''' in drive order wins, and any exception ends the search with False.
     ''' </summary>
     Function DetectRemovableDrive(ByVal name As String, ByRef foundDrive As IO.DriveInfo) As Boolean
 
