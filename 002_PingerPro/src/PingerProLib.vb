@@ -461,7 +461,8 @@ Module PingerProLib
         Dim dataFile As String
         Dim saveFile As String
         Dim pWriter As PdfWriter
-
+        ' This PDF library leaves the stream it writes to open, so each report closes its own.
+        Dim pdfStream As FileStream = Nothing
 
         dataFileList = PingerProLib.GetOpenFileNames(CustomStrings.StrReportFiles & " (A*)|*", CustomStrings.StrSelectDataFile)
         If dataFileList.Count > 0 Then
@@ -472,7 +473,8 @@ Module PingerProLib
                 saveFileDialog1.RestoreDirectory = True
                 If saveFileDialog1.ShowDialog() = DialogResult.OK Then
                     saveFile = saveFileDialog1.FileName
-                    pWriter = PdfWriter.GetInstance(iDoc, New FileStream(saveFile, FileMode.Create))
+                    pdfStream = New FileStream(saveFile, FileMode.Create)
+                    pWriter = PdfWriter.GetInstance(iDoc, pdfStream)
                     iDoc.Open()
                     For Each dataFile In dataFileList
                         If CheckDataFileValid(dataFile, False) = True Then
@@ -485,8 +487,9 @@ Module PingerProLib
                     Next
                     iDoc.Close()
                     pWriter.Close()
+                    pdfStream.Close()
                     If OpenReports Then
-                        System.Diagnostics.Process.Start(saveFile)
+                        OpenReport(saveFile)
                     Else
                         MsgBox(CustomStrings.PromptReportComplete)
                     End If
@@ -503,7 +506,8 @@ Module PingerProLib
                         iDoc = New Document(PageSize.LETTER)
                         Try
                             ' FileMode.Create replaces an existing report of the same name.
-                            pWriter = PdfWriter.GetInstance(iDoc, New FileStream(dataFile & ".pdf", FileMode.Create))
+                            pdfStream = New FileStream(dataFile & ".pdf", FileMode.Create)
+                            pWriter = PdfWriter.GetInstance(iDoc, pdfStream)
                             iDoc.Open()
                             GenerateReportGeneric(dataFile, iDoc, pWriter, False, CSVReport)
                         Catch ioe As IOException
@@ -514,9 +518,10 @@ Module PingerProLib
                             ' The document is closed even when writing fails. Closing it also closes the
                             ' writer; closing the writer first would write the file twice.
                             iDoc.Close()
+                            pdfStream?.Close()
                         End Try
                         If OpenReports Then
-                            System.Diagnostics.Process.Start(dataFile & ".pdf")
+                            OpenReport(dataFile & ".pdf")
                         Else
                             MsgBox(CustomStrings.PromptReportComplete)
                         End If
@@ -524,6 +529,17 @@ Module PingerProLib
                 Next
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Opens a finished report. Mono can't start a document, so there it is handed to xdg-open.
+    ''' </summary>
+    Private Sub OpenReport(ByVal reportFile As String)
+        Try
+            System.Diagnostics.Process.Start(reportFile)
+        Catch ex As System.ComponentModel.Win32Exception
+            System.Diagnostics.Process.Start("xdg-open", """" & reportFile & """")
+        End Try
     End Sub
 
     ''' <summary>
