@@ -52,7 +52,7 @@ Namespace PingerProData
             hndl = GCHandle.Alloc(UnsafeArray, GCHandleType.Pinned)
             ptr = hndl.AddrOfPinnedObject 'Point ptr to struct
 
-            Marshal.Copy(ptr, ByteArray, 0, Marshal.SizeOf(UnsafeArray))
+            Marshal.Copy(ptr, ByteArray, 0, Marshal.SizeOf(UnsafeArray) \ 2) 'the count is in 16-bit elements
             hndl.Free()
             Return ByteArray
         End Function

@@ -331,7 +331,7 @@ Namespace PingerProData
 
             Me.payload = s.payload
             Me.timeout_sec = s.timeout_sec
-            Me.interval_ms = s.timeout_sec
+            Me.interval_ms = s.interval_ms
             Me.listcount = s.listcount
             Me.detailview = s.detailview
             Me.replyview = s.replyview
