@@ -116,8 +116,9 @@ Module PingerProLib
 
         If result = Windows.Forms.DialogResult.OK Then
             dirName = fbd.SelectedPath
-            ' Without the labelled drive nothing is copied and the result stays False.
-            If DetectRemovableDrive("PINGERPRO", myDrive) Then
+            ' Without the labelled drive, or its archive, nothing is copied and the result stays
+            ' False.
+            If DetectRemovableDrive("PINGERPRO", myDrive) AndAlso File.Exists(IO.Path.Combine(myDrive.RootDirectory.ToString(), compFileName)) Then
                 ' Path.Combine adds the separator that a drive root lacks under Mono.
                 compFileName = IO.Path.Combine(myDrive.RootDirectory.ToString(), compFileName)
                 Using zip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(compFileName)
@@ -177,7 +178,7 @@ Module PingerProLib
                 Return result
             End If
         Next result
-        result.Text = ""
+        result = New ListViewItem
         Return result
     End Function
 
@@ -512,7 +513,10 @@ Module PingerProLib
                             GenerateReportGeneric(dataFile, iDoc, pWriter, False, CSVReport)
                         Catch ioe As IOException
                             MsgBox("File Access Error Creating PDF File!", MsgBoxStyle.Critical)
+                            Continue For
                         Catch ex As Exception
+                            MsgBox(CustomStrings.StrDataFileFormatError & ": " & dataFile, MsgBoxStyle.Exclamation)
+                            Continue For
 
                         Finally
                             ' The document is closed even when writing fails. Closing it also closes the
@@ -756,7 +760,8 @@ Module PingerProLib
         Dim reportMode As ReportType
         Dim newLine As PingerProData.m_ping_result_s
 
-        ReadDataFile(DataFile, d, UseDataDirectory)
+        If Not ReadDataFile(DataFile, d, UseDataDirectory) Then Return False
+        reportMode = ReadDataFileType(DataFile, UseDataDirectory)
         ' The CSV is written beside the data file as "<data file>.csv", replacing any earlier one.
         Dim text As New IO.StreamWriter(DataFile & ".csv")
         text.WriteLine("Company Name" & comma & My.Settings.CompanyName)
@@ -795,7 +800,6 @@ Module PingerProLib
         Else
             text.WriteLine(CustomStrings.StrMacAddress & comma & d.macaddr.addr)
         End If
-        text.WriteLine(CustomStrings.StrMacAddress & comma & d.profile.macaddr.addr)
         text.WriteLine(CustomStrings.StrIpType & comma & d.ipv4addr.dhcpString)
         text.WriteLine(CustomStrings.StrIpAddress & comma & d.ipv4addr.addr.addr)
         text.WriteLine(CustomStrings.StrSubnet & comma & d.ipv4addr.subnet.addr)
@@ -1566,6 +1570,10 @@ Module PingerProLib
         bm.Save(Application.StartupPath & "\result.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
 
         myGraphics.Dispose()
+        picLeft.Dispose()
+        picMiddle.Dispose()
+        picRight.Dispose()
+        bm.Dispose()
 
     End Sub
 
@@ -1663,6 +1671,7 @@ Module PingerProLib
             myGraphics.DrawImage(My.Resources.SBlack, New Point(190, 8 * 24))
         End If
 
+        myGraphics.Dispose()
         Return canvas
     End Function
 
@@ -2039,6 +2048,7 @@ Module PingerProLib
                 'Read the next line
                 line = sr.ReadLine()
             Loop
+            sr.Close()
 
             If found Then
                 Return result

@@ -40,4 +40,14 @@ Public Class DriveTests
         Assert.Contains("A0202", copies)
     End Sub
 
+    <Fact>
+    Public Sub AnArchiveEntryMissingFromTheListLeavesTheListAlone()
+        Using view As New ListView
+            view.Items.Add("A0201")
+            view.Items.Add("A0202")
+            Assert.Equal("", PingerProLib.FindListItemByText(view.Items, "A0203").Text)
+            Assert.Equal("A0202", view.Items(1).Text)
+        End Using
+    End Sub
+
 End Class

@@ -24,6 +24,7 @@ Public Class ReportTests
         Assert.Contains("Identity Request,True", csv)
         Assert.Contains("EAP Success,False", csv)
         Assert.Contains("Ping Targets Found,1", csv)
+        Assert.Equal("MAC Address,00:11:22:33:44:55", Assert.Single(csv, Function(l) l.StartsWith("MAC Address,")))
         Assert.Contains("Ping Targets Attempted,2", csv)
         Assert.Contains(csv, Function(l) l.StartsWith("1,192.0.2.1,00:00:0c:12:34:56,""Cisco") AndAlso l.EndsWith(",4,0,0,1.500,2.000,2.500"))
         Assert.Contains("2,192.0.2.99,,"""",4,4,0,0.000,0.000,0.000", csv)
@@ -52,6 +53,16 @@ Public Class ReportTests
         Assert.Contains("CDP/LLDP Details,CDP: switch2 port Fa0/1", csv)
         Assert.Contains("IP Address,198.51.100.7", csv)
         Assert.Contains(csv, Function(l) l.StartsWith("1,198.51.100.1,00:00:0c:ab:cd:ef,""Cisco") AndAlso l.EndsWith(",5,1,0,1.000,2.000,3.000"))
+    End Sub
+
+    <Fact>
+    Public Sub PingReportLeavesOutTheSwitchText()
+        Dim ping0() As Byte = TestData.Auto0()
+        TestData.Put(ping0, 0, "PING")
+        Dim dataFile As String = TestData.Report("PING0", ping0)
+
+        Assert.DoesNotContain("CDP: switch2 port Fa0/1", TestData.PdfText(dataFile & ".pdf"))
+        Assert.DoesNotContain(File.ReadAllLines(dataFile & ".csv"), Function(l) l.Contains("CDP: switch2"))
     End Sub
 
     <Fact>
@@ -93,6 +104,7 @@ Public Class ReportTests
         doc.Open()
         Assert.False(PingerProLib.GenerateReportGeneric(dataFile, doc, writer, False, True))
         Assert.False(File.Exists(dataFile & ".csv"))
+        Assert.False(PingerProLib.GenerateCsvAutoPing(dataFile, False))
 
         Assert.False(PingerProLib.CheckDataFileValid(TestData.WriteDataFile("JUNK", TestData.NewFile(4284, "JUNK", 0)), False))
         Assert.True(PingerProLib.CheckDataFileValid(TestData.WriteDataFile("AUTO3OK", TestData.Auto3(1)), False))
