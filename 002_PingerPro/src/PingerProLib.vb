@@ -479,7 +479,11 @@ Module PingerProLib
                     iDoc.Open()
                     For Each dataFile In dataFileList
                         If CheckDataFileValid(dataFile, False) = True Then
-                            GenerateReportGeneric(dataFile, iDoc, pWriter, False, CSVReport)
+                            Try
+                                GenerateReportGeneric(dataFile, iDoc, pWriter, False, CSVReport)
+                            Catch ex As Exception
+                                MsgBox(CustomStrings.StrDataFileFormatError & ": " & dataFile, MsgBoxStyle.Exclamation)
+                            End Try
                             ' NewPage after every file starts the next report on a fresh page.
                             iDoc.NewPage()
                         Else
