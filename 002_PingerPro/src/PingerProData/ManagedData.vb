@@ -1,5 +1,5 @@
-Imports PingerPro.PingerProUnsafeData.DataStructsUnsafe
-Imports UnsafeDataStructs
+Imports PingerProUnsafeData.DataStructsUnsafe
+Imports PingerProUnsafeData
 
 Namespace PingerProData
 
