@@ -20,7 +20,7 @@ Public Class FrmOptions
         My.Settings.Save()
     End Sub
 
-    Private Sub Dialog1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = "PingerPro Tools Options"
         Me.BackgroundImage = My.Resources.PingerProbackground_transparent
         Me.BackgroundImageLayout = ImageLayout.Stretch

@@ -555,7 +555,7 @@ Module PingerProLib
     ''' a file is written after its PDF content.
     ''' </summary>
     Public Function GenerateReportGeneric(ByVal DataFile As String, ByRef PdfDoc As Document, _
-            ByRef writer As PdfWriter, ByVal UseDataDirectory As Boolean, ByVal CVSReport As Boolean) As Boolean
+            ByRef writer As PdfWriter, ByVal UseDataDirectory As Boolean, ByVal CSVReport As Boolean) As Boolean
         Dim revision As UInt16 = ReadDataFileRevision(DataFile, UseDataDirectory)
         Dim fileType As ReportType = ReadDataFileType(DataFile, UseDataDirectory)
         Select Case fileType
@@ -564,7 +564,7 @@ Module PingerProLib
                     Return False
                 Else
                     GenerateAutoPingReport(DataFile, PdfDoc, writer, UseDataDirectory, fileType)
-                    If CVSReport Then GenerateCsvAutoPing(DataFile, UseDataDirectory)
+                    If CSVReport Then GenerateCsvAutoPing(DataFile, UseDataDirectory)
                     Return True
                 End If
 
@@ -573,14 +573,14 @@ Module PingerProLib
                     Return False
                 Else
                     GenerateAutoPingReport(DataFile, PdfDoc, writer, UseDataDirectory, fileType)
-                    If CVSReport Then GenerateCsvAutoPing(DataFile, UseDataDirectory)
+                    If CSVReport Then GenerateCsvAutoPing(DataFile, UseDataDirectory)
                     Return True
                 End If
 
             Case ReportType.Cable
                 ' Cable files have no revision check here.
                 GenerateCableReport(DataFile, PdfDoc, writer, UseDataDirectory)
-                If CVSReport Then GenerateCsvCableReport(DataFile, UseDataDirectory)
+                If CSVReport Then GenerateCsvCableReport(DataFile, UseDataDirectory)
                 Return True
 
             Case ReportType.Unknown
@@ -868,7 +868,7 @@ Module PingerProLib
     Private Function ReadDataFileType(ByVal DataFile As String, ByVal UseDataDirectory As Boolean) As ReportType
         Dim br As BinaryReader
         Dim typeString As String
-        Dim pingType As ReportType
+        Dim fileType As ReportType
         Try
             If UseDataDirectory Then
                 br = New BinaryReader(File.Open(m_DataFilePath & "\" & DataFile, FileMode.Open))
@@ -879,20 +879,20 @@ Module PingerProLib
             typeString = System.Text.Encoding.Default.GetString(br.ReadBytes(4))
             br.Close()
             If typeString.Equals("WIRE") Then
-                pingType = ReportType.Cable
+                fileType = ReportType.Cable
             ElseIf typeString.Equals("PING") Then
-                pingType = ReportType.Ping
+                fileType = ReportType.Ping
             ElseIf typeString.Equals("AUTO") Then
-                pingType = ReportType.Auto
+                fileType = ReportType.Auto
             Else
-                pingType = ReportType.Unknown
+                fileType = ReportType.Unknown
             End If
         Catch ex As Exception
             'recast as unknown
-            pingType = ReportType.Unknown
+            fileType = ReportType.Unknown
         End Try
 
-        Return pingType
+        Return fileType
     End Function
 
     ''' <summary>
@@ -995,10 +995,10 @@ Module PingerProLib
     ''' </summary>
     Sub loadReportFonts(ByVal altLang As Boolean)
         Dim bfHan As BaseFont
-        Dim csvHanJson As String = Application.StartupPath & "\BabelStoneHan.ttf"
+        Dim hanFontFile As String = Application.StartupPath & "\BabelStoneHan.ttf"
 
         If altLang Then
-            bfHan = BaseFont.CreateFont(csvHanJson, BaseFont.IDENTITY_H, BaseFont.EMBEDDED)
+            bfHan = BaseFont.CreateFont(hanFontFile, BaseFont.IDENTITY_H, BaseFont.EMBEDDED)
             font16 = New Font(bfHan, 12)
             localFont8 = New Font(bfHan, 8)
 
