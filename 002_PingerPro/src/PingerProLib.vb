@@ -740,7 +740,6 @@ Module PingerProLib
             ' If less than 112 points remain above the bottom margin, a new page starts before the
             ' next target, so its heading stays with its table.
             remainingRoom = Writer.GetVerticalPosition(False) - PdfDoc.BottomMargin
-            remainingRoom = Writer.GetVerticalPosition(False) - PdfDoc.BottomMargin
             If remainingRoom < 112 Then
                 PdfDoc.Add(p)
                 PdfDoc.NewPage()
@@ -762,7 +761,6 @@ Module PingerProLib
         Dim d As PingerProData.ManagedPingData
         Dim index As Integer
         Dim reportMode As ReportType
-        Dim newLine As PingerProData.m_ping_result_s
 
         If Not ReadDataFile(DataFile, d, UseDataDirectory) Then Return False
         reportMode = ReadDataFileType(DataFile, UseDataDirectory)
@@ -827,12 +825,11 @@ Module PingerProLib
 
         index = 1
         For Each result In d.PingResults
-            newLine = result
             ' The vendor is quoted because vendor names can contain commas.
-            text.WriteLine(index.ToString & comma & newLine.ipaddr.addr & comma & newLine.macaddr & comma & _
-                           Chr(34) & ouiLookup(newLine.macaddr) & Chr(34) & comma & newLine.attempts & comma & _
-                           newLine.lost & comma & newLine.bad & comma & newLine.min_ms.ToString("0.000") & comma & _
-                           newLine.avg_ms.ToString("0.000") & comma & newLine.max_ms.ToString("0.000"))
+            text.WriteLine(index.ToString & comma & result.ipaddr.addr & comma & result.macaddr & comma & _
+                           Chr(34) & ouiLookup(result.macaddr) & Chr(34) & comma & result.attempts & comma & _
+                           result.lost & comma & result.bad & comma & result.min_ms.ToString("0.000") & comma & _
+                           result.avg_ms.ToString("0.000") & comma & result.max_ms.ToString("0.000"))
             index = index + 1
         Next
 
@@ -1028,7 +1025,6 @@ Module PingerProLib
     Public Function TablePingConnection(ByRef d As PingerProData.ManagedPingData) As PdfPTable
         Dim t As PdfPTable
         Dim x As Integer() = New Integer() {1, 1}
-        Dim newCell As PdfPCell
 
         t = New PdfPTable(2)
         t.DefaultCell.Border = 0
@@ -1191,7 +1187,6 @@ Module PingerProLib
     Public Function TablePingHeader(ByVal DataFile As String, ByVal Time As Date) As PdfPTable
         Dim t As PdfPTable
         Dim x As Integer() = New Integer() {1, 2}
-        Dim newCell As PdfPCell
 
         t = New PdfPTable(2)
         t.DefaultCell.Border = 0
@@ -1220,7 +1215,6 @@ Module PingerProLib
     Public Function TablePOEResults(ByRef s As PingerProData.m_poe_result_s) As PdfPTable
         Dim t As PdfPTable
         Dim x As Integer() = New Integer() {1, 2}
-        Dim newCell As PdfPCell
 
         t = New PdfPTable(2)
         t.DefaultCell.Border = 0
@@ -1266,7 +1260,6 @@ Module PingerProLib
     Public Function TableWireLengths(ByVal lengths() As Double) As PdfPTable
         Dim t As PdfPTable
         Dim x As Integer() = New Integer() {1, 1}
-        Dim newCell As PdfPCell
 
         t = New PdfPTable(2)
         t.DefaultCell.Border = 0
@@ -1588,7 +1581,6 @@ Module PingerProLib
         Dim longCable As Boolean
         Dim splitCable() As Boolean
         Dim t(7) As Integer
-        Dim res As Integer
         Dim canvas As Bitmap
 
         'Size: width is 2 x ~25pixels*2digits + ~7pixles*3 bars. Height is 8 digets and 7 gaps.

@@ -34,7 +34,6 @@ Namespace PingerProData
             ' The returned array is one byte longer than the native buffer, and its last byte is
             ' zero.
             Dim ByteArray(Marshal.SizeOf(UnsafeArray)) As Byte 'its one byte larger than UnsafeArray
-            Dim ab As Byte = &H0
             hndl = GCHandle.Alloc(UnsafeArray, GCHandleType.Pinned)
             ptr = hndl.AddrOfPinnedObject 'Point ptr to struct
 
@@ -48,7 +47,6 @@ Namespace PingerProData
             Dim hndl As GCHandle = New GCHandle
             Dim ptr As IntPtr 'Pointer to the UnsafeArray
             Dim ByteArray(Marshal.SizeOf(UnsafeArray)) As Int16 'its one element larger than UnsafeArray
-            Dim ab As Byte = &H0
             hndl = GCHandle.Alloc(UnsafeArray, GCHandleType.Pinned)
             ptr = hndl.AddrOfPinnedObject 'Point ptr to struct
 
@@ -63,7 +61,6 @@ Namespace PingerProData
             Dim ptr As IntPtr 'Pointer to the UnsafeArray
             Dim ByteArray(Marshal.SizeOf(UnsafeArray)) As Byte 'its one byte larger than UnsafeArray
 
-            Dim Char0 As Byte = &H0
             hndl = GCHandle.Alloc(UnsafeArray, GCHandleType.Pinned)
             ptr = hndl.AddrOfPinnedObject 'Point ptr to struct
 

@@ -266,7 +266,6 @@ Namespace PingerProData
         Public pairs As String
 
         Sub New(ByRef s As PingerProUnsafeData.DataStructsUnsafe.poe_result_s)
-            Dim ppos As Boolean = True
             If s.poe_detected = True Then Me.poe_detected = "Yes" Else Me.poe_detected = "No"
 
             ' Only 0 to 3 are mapped; any other value leaves poe_type Nothing.
@@ -283,11 +282,10 @@ Namespace PingerProData
 
             Me.voltage = Conversion.ConvertUnsafeArrtoString(s.voltage)
 
-            ' ppos is True, so the two cases cover both Boolean values and polarity is always set.
             Select Case s.polarity
                 Case False
                     Me.polarity = "Negative"
-                Case ppos
+                Case True
                     Me.polarity = "Positive"
             End Select
 
